@@ -111,7 +111,112 @@ Public Class Form1
     End Sub
 #End Region
 
+#Region "   計算"
 
+    ''' <summary>
+    ''' 長方形要素(4節点12自由度, w = 1, x, y, x², xy, y², x³, x²y, xy², y³, x³y, xy³)で全体剛性を組み、
+    ''' 荷重と境界条件を入れて LEQ で TU を求める。各節点の未知数は w, θx = ∂w/∂y, θy = -∂w/∂x。
+    ''' </summary>
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Cursor = Cursors.WaitCursor
+        ReDim TK(N, N)
+        ReDim TF(N)
+
+        Dim GP() As Double = {0, -Math.Sqrt(0.6), 0, Math.Sqrt(0.6)} 'Gauss 3点
+        Dim GW() As Double = {0, 5 / 9, 8 / 9, 5 / 9}
+        Dim SX(4), SY(4) As Double '頂点の位置 ±1
+        Dim B(3, 12), DM(3, 3) As Double
+        Dim G(12) As Integer '要素の未知数の全体番号
+        Dim k, i, j, l, m, p, q, IM As Integer
+        Dim XC, YC, A, BB, D, S, T, S0, T0, W As Double
+
+        For k = 1 To NE
+            XC = 0
+            YC = 0
+            For i = 1 To 4
+                XC = XC + X(II(i, k)) / 4
+                YC = YC + Y(II(i, k)) / 4
+            Next i
+            A = Math.Abs(X(II(1, k)) - XC) '要素の半幅
+            BB = Math.Abs(Y(II(1, k)) - YC)
+            For i = 1 To 4
+                SX(i) = Math.Sign(X(II(i, k)) - XC)
+                SY(i) = Math.Sign(Y(II(i, k)) - YC)
+            Next i
+
+            IM = MM(k) '材料番号
+            D = EE(IM) * HH(IM) ^ 3 / (12 * (1 - PP(IM) ^ 2))
+            DM(1, 1) = D : DM(2, 2) = D : DM(3, 3) = D * (1 - PP(IM)) / 2
+            DM(1, 2) = D * PP(IM) : DM(2, 1) = D * PP(IM)
+
+            ReDim EK(12, 12)
+            For p = 1 To 3
+                For q = 1 To 3
+                    S = GP(p)
+                    T = GP(q)
+                    W = GW(p) * GW(q) * A * BB
+                    '曲率 -w,xx, -w,yy, -2w,xy
+                    For i = 1 To 4
+                        S0 = S * SX(i)
+                        T0 = T * SY(i)
+                        j = 3 * i - 2
+                        B(1, j) = 0.75 * S0 * (1 + T0) / A ^ 2
+                        B(2, j) = 0.75 * T0 * (1 + S0) / BB ^ 2
+                        B(3, j) = -SX(i) * SY(i) * (4 - 3 * S0 ^ 2 - 3 * T0 ^ 2) / (4 * A * BB)
+                        B(1, j + 1) = 0
+                        B(2, j + 1) = -SY(i) * (6 * T0 + 2) * (1 + S0) / (8 * BB)
+                        B(3, j + 1) = -SX(i) * (3 * T0 ^ 2 + 2 * T0 - 1) / (4 * A)
+                        B(1, j + 2) = SX(i) * (6 * S0 + 2) * (1 + T0) / (8 * A)
+                        B(2, j + 2) = 0
+                        B(3, j + 2) = SY(i) * (3 * S0 ^ 2 + 2 * S0 - 1) / (4 * BB)
+                    Next i
+                    For i = 1 To 12
+                        For j = 1 To 12
+                            For l = 1 To 3
+                                For m = 1 To 3
+                                    EK(i, j) = EK(i, j) + B(l, i) * DM(l, m) * B(m, j) * W
+                                Next m
+                            Next l
+                        Next j
+                    Next i
+                Next q
+            Next p
+
+            For i = 1 To 12
+                G(i) = 3 * II((i + 2) \ 3, k) - 3 + (i - 1) Mod 3 + 1
+            Next i
+            For i = 1 To 12
+                For j = 1 To 12
+                    TK(G(i), G(j)) = TK(G(i), G(j)) + EK(i, j)
+                Next j
+            Next i
+        Next k
+
+        For j = 1 To NF
+            For l = 1 To 3
+                TF(3 * IIF(j) - 3 + l) = TF(3 * IIF(j) - 3 + l) + FF(l, j)
+            Next l
+        Next j
+
+        '境界条件: 固定する未知数の行と列を消し、対角を1にする
+        For i = 1 To NB
+            For l = 1 To 3
+                If IZ(l, i) = 1 Then
+                    p = 3 * IB(i) - 3 + l
+                    For j = 1 To N
+                        TK(p, j) = 0
+                        TK(j, p) = 0
+                    Next j
+                    TK(p, p) = 1
+                    TF(p) = 0
+                End If
+            Next l
+        Next i
+
+        LEQ(N)
+        Cursor = Cursors.Default
+    End Sub
+#End Region
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         Cursor = Cursors.WaitCursor '砂時計のマウスポインタになる
