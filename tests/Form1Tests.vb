@@ -21,6 +21,7 @@ Public Class Form1Tests
                 Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f IsNot form)
                 If dialog IsNot Nothing Then
                     If TypeOf dialog.ActiveControl Is ComboBox Then dialog.ActiveControl.Text = path
+                    ' Mono's message box keeps its text in msgbox_text.
                     Dim text As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                     If text IsNot Nothing Then Messages.Add(text.GetValue(dialog))
                     If dialog.AcceptButton Is Nothing Then dialog.Close() Else dialog.AcceptButton.PerformClick()
@@ -32,8 +33,11 @@ Public Class Form1Tests
                     busy = True
                     Dim button As Button = form.Controls.Find(queue.Dequeue(), True)(0)
                     form.BeginInvoke(Sub()
-                                         button.PerformClick()
-                                         busy = False
+                                         Try
+                                             button.PerformClick()
+                                         Finally
+                                             busy = False
+                                         End Try
                                      End Sub)
                 End If
             End Sub
