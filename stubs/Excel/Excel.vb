@@ -18,7 +18,6 @@ Namespace Excel
 
         Public Sub New()
             AddHandler System.Windows.Forms.Application.ApplicationExit, Sub() Workbooks.Save()
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Workbooks.Save()
         End Sub
 
         ''' <summary>The index-th sheet (1-based) of the workbook opened last.</summary>
