@@ -118,6 +118,10 @@ Public Class Form1
     ''' 荷重と境界条件を入れて LEQ で TU を求める。各節点の未知数は w, θx = ∂w/∂y, θy = -∂w/∂x。
     ''' </summary>
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If TU Is Nothing Then
+            MsgBox("データが読み込まれていません.データ入力を実行してから計算してください。")
+            Exit Sub
+        End If
         Cursor = Cursors.WaitCursor
         ReDim TK(N, N)
         ReDim TF(N)
@@ -219,10 +223,20 @@ Public Class Form1
 #End Region
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        If Not IsNumeric(TextBox1.Text) Then
+            MsgBox("変位図の変位拡大倍率を数値で入力してください。")
+            Exit Sub
+        End If
         Cursor = Cursors.WaitCursor '砂時計のマウスポインタになる
         MessageBox.Show("計算が終了するまで、Excel、AutoCadをアクティブにさせないでください。", "注意")
 
-        xlsheet = xlApp.Worksheets(6)
+        Try
+            xlsheet = xlApp.Worksheets(6)
+        Catch
+            Cursor = Cursors.Default
+            MsgBox("Excelが開かれていません.Excelを開いて再度実行してください。")
+            Exit Sub
+        End Try
         ' Output rows are node number plus 2. The cleared block, rows 3 to 3003, covers the
         ' 3000-node cap.
         xlsheet.Range("A3:J3003").Value = ""
@@ -263,8 +277,6 @@ Public Class Form1
             xlsheet.Cells(i + 1, 1) = X(i)
             xlsheet.Cells(i + 1, 2) = Y(i)
 
-            ' CDbl throws if the magnification is not numeric. By then sheet 6 is already written
-            ' and the cursor stays on wait.
             xlsheet.Cells(i + 1, 3) = CDbl(TextBox1.Text) * TU(3 * i - 2) 'わかり易いようにしているだけなので「*CDbl(TextBox1.Text)」は不要
 
         Next i

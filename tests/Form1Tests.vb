@@ -96,9 +96,11 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ReadWithoutWorkbookSaysSoAndReadsNothing()
-        Dim counts() As String = Run("", "Button1")
-        Assert.Equal({"Excelが開かれていません.Excelを開いて再度実行してください。"}, Messages)
+    Public Sub ButtonsWithoutWorkbookSaySo()
+        Dim counts() As String = Run("", "Button1", "Button6", "Button8")
+        Dim closed As String = "Excelが開かれていません.Excelを開いて再度実行してください。"
+        Assert.Equal({closed, "データが読み込まれていません.データ入力を実行してから計算してください。",
+                      "計算が終了するまで、Excel、AutoCadをアクティブにさせないでください。", closed}, Messages)
         Assert.Equal({"", "", "", "", ""}, counts)
     End Sub
 
