@@ -74,7 +74,6 @@ Public Class Form1
         Dim k As Integer
         Dim GG As Integer
         Dim IG1 As Integer
-        Dim kk As Integer
 
         For J = 1 To N - 1
             GG = J + 1
