@@ -292,7 +292,7 @@ Public Class Form1
         TextBox1.ImeMode = Windows.Forms.ImeMode.Alpha
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
             ' This fails when no workbook has been opened with Button7.
             xlsheet = xlApp.Worksheets(1)
